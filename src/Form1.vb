@@ -59,9 +59,10 @@ Public Class Form1
             'load selected word and it's rootword(s)
             For rwords = 1 To 31304
                 ' rootwords.msd and mobythe2.msd advance in step: each rw line pairs with one
-                ' block in mobythe2, ended by a line starting with "<" (skipped below). Only the
-                ' first 31304 root words are searched.
+                ' block in mobythe2, ended by a line starting with "<" (skipped below). At most
+                ' 31304 root words are searched, fewer when rootwords.msd ends first.
                 rootword = rw.ReadLine()
+                If rootword Is Nothing Then Exit For
                 If rootword = rwlookup Then
                     ' Skips the block's first line; the next line starts the displayed entry.
                     mobythe2.ReadLine()

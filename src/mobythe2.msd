@@ -1,0 +1,179 @@
+>>><<<BEGINNING of Mobysaurus>>><<<
+ amuse 
+amuse 
+beguile
+cheer
+delight
+divert
+entertain
+tickle
+<<<<<<<<<<
+ cackle 
+cackle 
+chortle
+chuckle
+giggle
+guffaw
+laugh
+titter
+<<<<<<<<<<
+ chatter 
+chatter 
+babble
+cackle
+gabble
+jabber
+<<<<<<<<<<
+ cackle 
+cackle 
+cluck
+crow
+gabble
+chatter
+jabber
+<<<<<<<<<<
+ cheer 
+cheer 
+applaud
+gladden
+hurrah
+joy
+merry
+whoop
+<<<<<<<<<<
+ cheerful 
+cheerful 
+blithe
+glad
+happy
+jolly
+merry
+sunny
+<<<<<<<<<<
+ chortle 
+chortle 
+cackle
+chuckle
+crow
+laugh
+<<<<<<<<<<
+ chuckle 
+chuckle 
+chortle
+giggle
+laugh
+snicker
+snigger
+<<<<<<<<<<
+ giggle 
+giggle 
+chuckle
+laugh
+snicker
+snigger
+titter
+twitter
+<<<<<<<<<<
+ glad 
+glad 
+cheerful
+delighted
+happy
+joyful
+pleased
+<<<<<<<<<<
+ grin 
+grin 
+beam
+simper
+smile
+smirk
+<<<<<<<<<<
+ happy 
+happy 
+cheerful
+content
+glad
+jolly
+joyful
+merry
+<<<<<<<<<<
+ hoot 
+hoot 
+boo
+catcall
+jeer
+toot
+<<<<<<<<<<
+ jolly 
+jolly 
+cheerful
+festive
+jovial
+merry
+<<<<<<<<<<
+ joy 
+joy 
+bliss
+cheer
+delight
+glee
+mirth
+<<<<<<<<<<
+ laugh 
+laugh 
+cackle
+chortle
+chuckle
+giggle
+guffaw
+roar
+titter
+<<<<<<<<<<
+ merry 
+merry 
+cheerful
+festive
+gay
+happy
+jolly
+mirthful
+<<<<<<<<<<
+ mirth 
+mirth 
+cheer
+gaiety
+glee
+jollity
+joy
+laughter
+<<<<<<<<<<
+ smile 
+smile 
+beam
+grin
+simper
+smirk
+<<<<<<<<<<
+ snicker 
+snicker 
+giggle
+snigger
+snort
+titter
+<<<<<<<<<<
+ titter 
+titter 
+chuckle
+giggle
+snicker
+tee-hee
+<<<<<<<<<<
+ whoop 
+whoop 
+cheer
+holler
+hurrah
+shout
+yell
+<<<<<<<<<<

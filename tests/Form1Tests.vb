@@ -20,9 +20,13 @@ Public Class Form1Tests
         target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {args})
     End Sub
 
+    Private Sub PressEnter()
+        Raise(form.ComboBox1, "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
+    End Sub
+
     Private Sub Look(word As String)
         form.ComboBox1.Text = word
-        Raise(form.ComboBox1, "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
+        PressEnter()
     End Sub
 
     ' A new empty folder, made the current one.
@@ -100,7 +104,7 @@ Public Class Form1Tests
         form.ComboBox1.Text = "joy"
         form.RichTextBox1.Text = "before"
         EmptyFolder()
-        Raise(form.ComboBox1, "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
+        PressEnter()
         Assert.Equal("before", form.RichTextBox1.Text)
     End Sub
 
@@ -108,7 +112,7 @@ Public Class Form1Tests
     Public Sub AWordInOtherCapitalsFindsNoEntryAndTheLookupEnds()
         form.ComboBox1.Text = "LAUGH"
         form.RichTextBox1.Text = "before"
-        Dim lookup As New Thread(Sub() Raise(form.ComboBox1, "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return))))
+        Dim lookup As New Thread(AddressOf PressEnter)
         lookup.IsBackground = True
         lookup.Start()
         Assert.True(lookup.Join(5000), "the lookup did not end")

@@ -159,6 +159,10 @@ altseq1:             'alternate sequence
         Catch
             ' Any failure, such as a missing word-list file, ends the lookup with no message.
             Exit Sub
+        Finally
+            ' Closes the two files on every way out, the early exits and failures included.
+            If Not rw Is Nothing Then rw.Close()
+            If Not mobythe2 Is Nothing Then mobythe2.Close()
         End Try
 
     End Sub

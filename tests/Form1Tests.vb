@@ -58,6 +58,13 @@ Public Class Form1Tests
         Return False
     End Function
 
+    ' A word list still open for reading can't be opened unshared.
+    Private Shared Sub AssertWordListsClosed()
+        For Each list As String In {"rootwords.msd", "mobythe2.msd"}
+            File.Open(list, FileMode.Open, FileAccess.Read, FileShare.None).Close()
+        Next
+    End Sub
+
     <Fact>
     Public Sub StartPutsTheCursorInTheWordBox()
         form.Show()
@@ -79,6 +86,7 @@ Public Class Form1Tests
         Look("chuckle")
         Assert.Equal("chuckle,chortle,giggle,laugh,snicker", form.RichTextBox1.Lines(0))
         Assert.Contains("chuckle", form.ComboBox1.Items.Cast(Of String)())
+        AssertWordListsClosed()
         Look("chuck")
         Assert.Equal("chuckle,chortle,giggle,laugh,snicker", form.RichTextBox1.Lines(0))
         Assert.Equal(1, form.ComboBox1.Items.Count)
@@ -97,6 +105,7 @@ Public Class Form1Tests
     Public Sub AWordWithTwoEntriesShowsBoth()
         Look("cackle")
         Assert.Equal({"cackle,chortle,chuckle,giggle,laugh,titter", "", " cackle,chatter", "", ""}, form.RichTextBox1.Lines)
+        AssertWordListsClosed()
     End Sub
 
     <Fact>

@@ -105,7 +105,6 @@ mainseq1:            'mainline sequence
                     RichTextBox1.ScrollToCaret()
                     Exit Sub
 altseq1:             'alternate sequence
-1777:
                     While mobythe2.Peek() <> Asc("<")
                         addword = mobythe2.ReadLine
                         mobybuddy = System.IO.File.OpenText("mobybuddy.msd")
@@ -229,7 +228,6 @@ altseq1:             'alternate sequence
             Exit Sub
         Catch errmess
         End Try
-100:
         Try
             Shell("mobysaurus.exe", 1)
         Catch errmess
@@ -287,7 +285,6 @@ altseq1:             'alternate sequence
                 Exit Sub
             Catch psset
             End Try
-1000:
             Try
                 worker = Shell("mobysaurus.exe", 1)
                 ' Brings forward the process just started, by its id.

@@ -98,7 +98,7 @@ mainseq1:            'mainline sequence
                         Next linecount
                         mobybuddy.Close()
                     End While
-                    RichTextBox1.AppendText(rootwordstr & Chr(13) & Chr(10) & Chr(13) & Chr(10))
+                    RichTextBox1.AppendText(rootwordstr & vbCrLf & vbCrLf)
                     ' Caret near the start plus ScrollToCaret keeps the view at the top after
                     ' appending.
                     RichTextBox1.Select(1, 0)
@@ -115,7 +115,7 @@ altseq1:             'alternate sequence
                         Next linecount
                         mobybuddy.Close()
                     End While
-                    RichTextBox1.AppendText(rootwordstr & Chr(13) & Chr(10) & Chr(13) & Chr(10))
+                    RichTextBox1.AppendText(rootwordstr & vbCrLf & vbCrLf)
                     ' Lines are read in pairs and only the first of each pair is compared, so the
                     ' matching line must sit at an odd offset from here.
                     While mobythe2.ReadLine() <> rwlookup
@@ -134,7 +134,7 @@ altseq1:             'alternate sequence
                         Next linecount
                         mobybuddy.Close()
                     End While
-                    RichTextBox1.AppendText(RTrim(rwlookup) & rootwordstr & Chr(13) & Chr(10) & Chr(13) & Chr(10))
+                    RichTextBox1.AppendText(RTrim(rwlookup) & rootwordstr & vbCrLf & vbCrLf)
                     RichTextBox1.Select(1, 0)
                     RichTextBox1.ScrollToCaret()
                     Exit Sub
@@ -229,7 +229,7 @@ altseq1:             'alternate sequence
         Catch errmess
         End Try
         Try
-            Shell("mobysaurus.exe", 1)
+            Shell("mobysaurus.exe", AppWinStyle.NormalFocus)
         Catch errmess
             MsgBox("Mobysaurus not found  ", MsgBoxStyle.Information, "Component missing")
             Exit Sub
@@ -286,7 +286,7 @@ altseq1:             'alternate sequence
             Catch psset
             End Try
             Try
-                worker = Shell("mobysaurus.exe", 1)
+                worker = Shell("mobysaurus.exe", AppWinStyle.NormalFocus)
                 ' Brings forward the process just started, by its id.
                 AppActivate(worker)
             Catch psset

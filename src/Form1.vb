@@ -14,19 +14,19 @@ Public Class Form1
         ComboBox1.Focus()
     End Sub
     Private Sub ListBox1_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedValueChanged
-        Dim tsynl As String
+        Dim selectedword As String
 
-        tsynl = Trim(ListBox1.GetItemText(ListBox1.SelectedItem))
+        selectedword = Trim(ListBox1.GetItemText(ListBox1.SelectedItem))
         ' The list can report a change with no selection, such as after TextChanged clears it, and
         ' that must not start a lookup.
-        If tsynl <> "" Then
+        If selectedword <> "" Then
             ' Setting the text fires TextChanged, which rebuilds this list before the lookup runs.
-            ComboBox1.Text = tsynl
-            ComboBox1.Items.Add(tsynl)
-            Button1_Click(ListBox1, e)
+            ComboBox1.Text = selectedword
+            ComboBox1.Items.Add(selectedword)
+            ShowEntry(ListBox1, e)
         End If
     End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowEntry(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim newline As String
         Dim linecount, rwords As Integer
         Dim rootword, rootwordstr, addword As String
@@ -168,7 +168,7 @@ altseq1:             'alternate sequence
     Private Sub ComboBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.TextChanged
         Try
             Dim tword As String
-            Dim fendsub As String
+            Dim token As String
             Dim synword As String
             Dim lines As Integer
             Dim synlinecount As Integer
@@ -177,10 +177,10 @@ altseq1:             'alternate sequence
             Dim mbrwlist As System.IO.StreamReader
             mbrwlist = System.IO.File.OpenText("mbrwlist.msd")       'open the mbrwlist file
             'extract the token word
-            fendsub = Space(2) & Trim(LCase(ComboBox1.Text))   'Make match case-insensitive
+            token = Space(2) & Trim(LCase(ComboBox1.Text))   'Make match case-insensitive
             For lines = 1 To 31304
                 tword = mbrwlist.ReadLine()
-                If InStr(LCase(tword), fendsub) > 0 Then   'if the token is present in the line
+                If InStr(LCase(tword), token) > 0 Then   'if the token is present in the line
                     'then...populate listbox
                     'input the root word to begin with
                     ListBox1.Items.Add(Trim(tword))
@@ -209,7 +209,7 @@ altseq1:             'alternate sequence
             If ListBox1.FindStringExact(Trim(ComboBox1.Text)) >= 0 Then
                 e.Handled = True
                 ComboBox1.Items.Add(Trim(ComboBox1.Text))
-                Button1_Click(ComboBox1, e)
+                ShowEntry(ComboBox1, e)
             Else : Beep() : e.Handled = True : Exit Sub
             End If
         ElseIf e.KeyChar = ChrW(Keys.Escape) Then
@@ -273,8 +273,8 @@ altseq1:             'alternate sequence
         ComboBox1.Focus()
     End Sub
     Private Sub RichTextBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RichTextBox1.MouseDown
-        Dim psset As Exception
-        Dim worker As Integer
+        Dim errmess As Exception
+        Dim processid As Integer
         ' Only a left double-click on a single selected word counts; selections holding list
         ' punctuation are ignored.
         If e.Button = MouseButtons.Left And e.Clicks = 2 And Trim(RichTextBox1.SelectedText) <> "" And InStr(RichTextBox1.SelectedText, ",") <= 0 And InStr(RichTextBox1.SelectedText, ".") <= 0 And InStr(RichTextBox1.SelectedText, ";") <= 0 Then
@@ -283,13 +283,13 @@ altseq1:             'alternate sequence
             Try
                 AppActivate("Mobysaurus V2.1 - Moby Thesaurus II & Roget's Thesaurus")
                 Exit Sub
-            Catch psset
+            Catch errmess
             End Try
             Try
-                worker = Shell("mobysaurus.exe", AppWinStyle.NormalFocus)
+                processid = Shell("mobysaurus.exe", AppWinStyle.NormalFocus)
                 ' Brings forward the process just started, by its id.
-                AppActivate(worker)
-            Catch psset
+                AppActivate(processid)
+            Catch errmess
                 MsgBox("Mobysaurus not found  ", MsgBoxStyle.Information, "Component missing")
                 Exit Sub
             End Try

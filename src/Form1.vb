@@ -151,10 +151,6 @@ altseq1:             'alternate sequence
                 'repeat loop ignoring page marker <<<<<<<...
             Next rwords
 
-            'Finally close the two files
-            rw.Close()
-            mobythe2.Close()
-
         Catch
             ' Any failure, such as a missing word-list file, ends the lookup with no message.
             Exit Sub
